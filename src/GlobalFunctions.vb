@@ -22,6 +22,7 @@ Module GlobalFunctions
 	Public LinkTasks As DataTable
 	Public LinkTasksRessources As DataTable
 	Public BaseCalendar As DataTable
+	Public RessourcesFilter As DataTable
 
     Friend WithEvents Pl As NewPlane
     Friend WithEvents Tl As TimeLine
