@@ -1,0 +1,127 @@
+Imports System.Globalization
+Imports System.Reflection
+Imports System.Threading
+Imports Planning
+
+' The board as the example host joins it, on a planning of its own in the local PostgreSQL.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Public MustInherit Class Board
+    Implements IDisposable
+    Public Const ConnectionString As String = "Host=localhost;Username=planning;Password=planning;Database=planning"
+    Protected ReadOnly Name As String = "T" & Guid.NewGuid.ToString("N").Substring(0, 10)
+    Protected ReadOnly Db As New PolyData.PolyData(ConnectionString)
+    Protected ReadOnly Pols As New PolymorpheRévolution.Polymorphes
+    ''' <summary>Monday of next week: inside the loaded window and the default charge window.</summary>
+    Protected ReadOnly Monday As Date = Date.Today.AddDays(7 - (CInt(Date.Today.DayOfWeek) + 6) Mod 7)
+    Protected Host As Form
+    Protected Gv As GlobalView
+
+    Protected Sub New()
+        Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
+        Db.SaveConfig("Planning_Lissage", "0")
+        GlobalFunctions.CurrentDr = Nothing : GlobalFunctions.DrInCopy = Nothing
+        ' A new process: no start date yet, as the timeline waits for one.
+        GetType(GlobalFunctions).GetField("_StartDate", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Date.MinValue)
+    End Sub
+
+    Protected Function Exec(ByVal Sql As String, ByVal ParamArray Values() As Object) As Object
+        Return Db.Execute(Sql, Values)
+    End Function
+
+    Protected Sub AddRessource(ByVal Code As String, Optional ByVal Order As Integer = 1, Optional ByVal Secondary As Integer = 0)
+        Exec("INSERT INTO PLANNING_RESSOURCES (PLANNING, CODE, DESIGNATION, ORDRE_APPARITION, SECONDAIRE) VALUES (@p0, @p1, @p2, @p3, @p4)", Name, Code, "Res " & Code, Order, Secondary)
+    End Sub
+
+    ''' <summary>Monday to Friday, 08:00-12:00 and 13:00-17:00.</summary>
+    Protected Sub AddCalendar()
+        For J = 1 To 5
+            Exec("INSERT INTO PLANNING_CALENDRIERS (PLANNING, JOUR, DEBUT, FIN, COULEUR) VALUES (@p0, @p1, @p2, @p3, 'LightGreen'), (@p0, @p1, @p4, @p5, 'LightGreen')", Name, J, #1/1/2000 8:00#, #1/1/2000 12:00#, #1/1/2000 13:00#, #1/1/2000 5:00:00 PM#)
+        Next
+    End Sub
+
+    Protected Function AddTask(ByVal Ressource As String, ByVal Designation As String, ByVal Debut As Object, ByVal Duree As Integer, Optional ByVal Locked As Integer = 0, Optional ByVal Unplanned As Integer = 0) As Integer
+        Return CInt(Exec("INSERT INTO PLANNING_TACHES (PLANNING, RESSOURCE, DESIGNATION, DEBUT, DUREE, VERROUILLER, NON_PLANIFIEE, COULEUR1) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, 'SkyBlue') RETURNING ID", Name, Ressource, Designation, Debut, Duree, Locked, Unplanned))
+    End Function
+
+    Protected Function Task(ByVal Id As Integer) As DataRow
+        Return Db.Fill("SELECT * FROM PLANNING_TACHES WHERE ID = @p0", "PLANNING_TACHES", Nothing, Id).Rows(0)
+    End Function
+
+    Protected Function Loaded(ByVal Id As Integer) As DataRow
+        Return GlobalFunctions.Tasks.Select("ID = " & Id.ToString).FirstOrDefault
+    End Function
+
+    ''' <summary>Shows the board in a form, as the example does, and loads the planning.</summary>
+    Protected Sub Open()
+        Host = New Form With {.ClientSize = New Size(1400, 850), .KeyPreview = True}
+        Gv = New GlobalView With {.Dock = DockStyle.Fill}
+        Host.Controls.Add(Gv)
+        For Each T As ToolStrip In Gv.GetTS
+            T.Visible = True : T.Dock = DockStyle.Top : Host.Controls.Add(T)
+        Next
+        Host.Show()
+        Gv.LoadData(ConnectionString, Pols, Name)
+        Pump()
+    End Sub
+
+    Protected Shared Sub Pump(Optional ByVal Milliseconds As Integer = 50)
+        Dim Until = Now.AddMilliseconds(Milliseconds)
+        Do
+            Application.DoEvents() : Thread.Sleep(10)
+        Loop While Now < Until
+    End Sub
+
+    ''' <summary>Answers the next modal dialog: Act gets it once it is shown.</summary>
+    Protected Shared Sub OnDialog(ByVal Act As Action(Of Form))
+        Dim T As New Windows.Forms.Timer With {.Interval = 100}
+        AddHandler T.Tick, Sub()
+                               For Each F As Form In Application.OpenForms
+                                   If F.Modal AndAlso F.Visible Then
+                                       T.Stop() : T.Dispose()
+                                       Act(F)
+                                       Exit Sub
+                                   End If
+                               Next
+                           End Sub
+        T.Start()
+    End Sub
+
+    ''' <summary>Answers the next modal dialog with the button that gives R.</summary>
+    Protected Shared Sub Answer(ByVal R As DialogResult)
+        OnDialog(Sub(F) Press(F, R))
+    End Sub
+
+    Protected Shared Sub Press(ByVal F As Form, ByVal R As DialogResult)
+        Dim B = Buttons(F).FirstOrDefault(Function(x) x.DialogResult = R)
+        If B Is Nothing Then F.DialogResult = R Else B.PerformClick()
+    End Sub
+
+    Private Shared Iterator Function Buttons(ByVal C As Control) As IEnumerable(Of Button)
+        For Each Child As Control In C.Controls
+            If TypeOf Child Is Button Then Yield CType(Child, Button)
+            For Each B In Buttons(Child)
+                Yield B
+            Next
+        Next
+    End Function
+
+    Protected Shared Sub Mouse(ByVal C As Control, ByVal Kind As String, ByVal X As Integer, ByVal Y As Integer, Optional ByVal Button As MouseButtons = MouseButtons.Left)
+        GetType(Control).GetMethod("On" & Kind, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, New Object() {New MouseEventArgs(Button, 1, X, Y, 0)})
+    End Sub
+
+    ''' <summary>Client point of the plane at a date on a resource's row (no scroll).</summary>
+    Protected Function At(ByVal D As Date, ByVal Ressource As String) As Point
+        Return New Point(GlobalFunctions.Pl.GetXFromDate(D) - GlobalFunctions.Pl.HorizontalScroll.Value + 2, GlobalFunctions.Rg.GetyPosition(Ressource) - GlobalFunctions.Pl.VerticalScroll.Value + 10)
+    End Function
+
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        If Host IsNot Nothing Then Host.Dispose()
+        Exec("DELETE FROM PLANNING_LIEN_TACHES WHERE ID_DEPART IN (SELECT ID FROM PLANNING_TACHES WHERE PLANNING = @p0)", Name)
+        For Each T In {"PLANNING_TACHES", "PLANNING_RESSOURCES", "PLANNING_CALENDRIERS", "PLANNING_PERIODES_NON_TRAVAILLEES", "PLANNING_LIEN_TACHES_RESSOURCES"}
+            Exec("DELETE FROM " & T & " WHERE PLANNING = @p0", Name)
+        Next
+        Exec("DELETE FROM POLY_CONFIG WHERE CLE LIKE @p0", "%" & Name & "%")
+        Db.SaveConfig("Planning_Lissage", "0")
+    End Sub
+End Class
