@@ -213,7 +213,7 @@ Module GlobalFunctions
         ' rounding: with Calage 10, 10:05 gives 60.5 → 60 → 10:00, while 10:15 gives 61.5 → 62 →
         ' 10:20.
         Dim Calaged As Integer = Math.Round(i / Calage, 0) * Calage
-        Return D.AddMinutes(-i + Calaged)
+        Return D.Date.AddMinutes(Calaged)
     End Function
 
     Public Property Zoom As ZoomType

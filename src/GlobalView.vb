@@ -1125,7 +1125,11 @@ Public Class GlobalView
     End Sub
 
 #Region "Menu contextuel"
+    ''' <summary>The plane point under the pointer when the context menu opened.</summary>
+    Dim _MenuPoint As Point
+
     Private Sub CMnu_Opening(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles CMnu.Opening
+        _MenuPoint = Pl.PointToClient(Cursor.Position)
         If GlobalFunctions.CurrentDr Is Nothing Then
             Cmnu_Copy.Enabled = False : Cmnu_CutTask.Enabled = False : Cmnu_DelTask.Enabled = False
             Cmnu_Left.Enabled = False : Cmnu_Right.Enabled = False : Cmnu_ScotchTask.Enabled = False
@@ -1153,7 +1157,31 @@ Public Class GlobalView
     End Sub
 
     Private Sub Cmnu_AddTask_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cmnu_AddTask.Click
+        If GlobalFunctions.Tasks Is Nothing Then Exit Sub
+        Dim Dr As DataRow = GlobalFunctions.Tasks.Clone.NewRow
+        Dr("DESIGNATION") = Cmnu_AddTask.Text
+        Dr("DUREE") = GlobalFunctions.MZoom
+        PlaceNewTask(Dr, sender IsNot Nothing)
+    End Sub
 
+    ''' <summary>
+    ''' Saves a new task on the row and at the date under the point where the menu was opened (under the
+    ''' pointer for a key), snapped as a drop is, then shows it.
+    ''' </summary>
+    Private Sub PlaceNewTask(ByVal Dr As DataRow, ByVal FromMenu As Boolean)
+        Dim P As Point = If(FromMenu, _MenuPoint, Pl.PointToClient(Cursor.Position))
+        P.Offset(Pl.HorizontalScroll.Value, Pl.VerticalScroll.Value)
+        Dim RessourceId As String = Rg.GetRessourceByy(P.Y)
+        If RessourceId Is Nothing Then Exit Sub
+        Dr("ID") = 0
+        Dr("PLANNING") = _Planning
+        Dr("RESSOURCE") = RessourceId
+        Dr("DEBUT") = If(GlobalFunctions.Calage = 0, Pl.GetDateFromX(P.X), GlobalFunctions.GetCalageDateFromX(P.X))
+        Dr("NON_PLANIFIEE") = 0
+        Dr.Table.Rows.Add(Dr)
+        _Pold.SaveDatarow(Dr, False, 0, "")
+        RefreshDataAndPosition()
+        ShowTaskById(CInt(Dr("ID")))
     End Sub
 
     Private Sub Cmnu_DelTask_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cmnu_DelTask.Click
@@ -1174,8 +1202,12 @@ Public Class GlobalView
         GlobalFunctions.DrInCopy = GlobalFunctions.CurrentDr
     End Sub
     Private Sub Cmnu_Paste_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cmnu_Paste.Click
-
-
+        If GlobalFunctions.DrInCopy Is Nothing Or GlobalFunctions.Tasks Is Nothing Then Exit Sub
+        ' A copy of the copied task's own fields, with a new ID and no cut parent.
+        Dim Dr As DataRow = GlobalFunctions.Tasks.Clone.NewRow
+        Dr.ItemArray = GlobalFunctions.DrInCopy.ItemArray
+        Dr("ID_TACHE_DECOUPE") = DBNull.Value
+        PlaceNewTask(Dr, sender IsNot Nothing)
     End Sub
 
     Private Sub Cmnu_CutTask_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cmnu_CutTask.Click

@@ -346,7 +346,7 @@ Public Class NewPlane
                     RaiseEvent DraggingCurrentTask()
                 End If
                 ' A link dropped on another task inserts a PLANNING_LIEN_TACHES row with
-                ' CHEVAUCHEMENT 0. The row is read back through IDENT_CURRENT and deleted if the
+                ' CHEVAUCHEMENT 0. The row is read back through IDENT_CURRENT into LinkTasks, where it comes last, and deleted if the
                 ' property dialog is cancelled. Dropping a task on itself creates nothing.
                 If IsLinking And LinkingDr IsNot Nothing Then
                     If LinkingDr Is CurrentDr Then
@@ -354,7 +354,7 @@ Public Class NewPlane
                         Dim LnkForm As New PropertyLink()
                         Dim pd As New PolyData.PolyData(ConnectionString)
                         pd.ExecuteQuery("INSERT PLANNING_LIEN_TACHES(ID_DEPART, ID_ARRIVEE, CHEVAUCHEMENT) SELECT " & CurrentDr("ID").ToString & "," & LinkingDr("ID").ToString & ",0", False, 0)
-                        Dim Dref = pd.GetDataQuery("SELECT * FROM PLANNING_LIEN_TACHES WHERE ID = IDENT_CURRENT('PLANNING_LIEN_TACHES')", "PLANNING_LIEN_TACHES", True, False, False, LinkTasks).AsEnumerable.ElementAtOrDefault(0)
+                        Dim Dref = pd.GetDataQuery("SELECT * FROM PLANNING_LIEN_TACHES WHERE ID = IDENT_CURRENT('PLANNING_LIEN_TACHES')", "PLANNING_LIEN_TACHES", True, False, False, LinkTasks).AsEnumerable.LastOrDefault
                         LnkForm.LoadData(Dref)
                         If LnkForm.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                             Dref.Delete()
@@ -652,17 +652,17 @@ Public Class NewPlane
                 ' target before the last vertical segment.
                 If Dr("x") < DrStart("x") + DrStart("w") + (2 * DeportLink) Then
                     y1 = y + (If(DrStart("y") < Dr("y"), 1, -1) * Math.Abs(((Dr("y") + (Dr("h") / 2)) - y) / 2))
-                    DrawLine(g, x, y, x1, y1, DrLnk("ID"), Dr("ID"))
+                    DrawLine(g, x, y, x1, y1, DrStart("ID"), Dr("ID"))
                     y = y1
                     x = Dr("x") - DeportLink
-                    DrawLine(g, x, y, x1, y1, DrLnk("ID"), Dr("ID"))
+                    DrawLine(g, x, y, x1, y1, DrStart("ID"), Dr("ID"))
                     x1 = x
                 End If
                 y1 = (Dr("y") + (Dr("h") / 2))
-                DrawLine(g, x, y, x1, y1, DrLnk("ID"), Dr("ID"))
+                DrawLine(g, x, y, x1, y1, DrStart("ID"), Dr("ID"))
                 x1 = Dr("x")
                 y = y1
-                DrawLine(g, x, y, x1, y1, DrLnk("ID"), Dr("ID"))
+                DrawLine(g, x, y, x1, y1, DrStart("ID"), Dr("ID"))
 
                 DrawLink(g, Dr)
             End If
