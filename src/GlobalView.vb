@@ -1095,7 +1095,7 @@ Public Class GlobalView
         Graph.DrawImage(Pl.GetImage(x1, x2), Rg.Width - x1, TL.Height + HHead)
         ' The image is written to the application folder, replacing the previous print, and is
         ' then opened.
-        Dim AdrImg As String = Application.StartupPath & "\Planning.jpg"
+        Dim AdrImg As String = IO.Path.Combine(Application.StartupPath, "Planning.jpg")
         BMP.Save(AdrImg, Imaging.ImageFormat.Jpeg)
         Pl.AutoScrollPosition = P
         Call PolymorpheRévolution.GlobalFunctions.FollowHyperLink(AdrImg)
