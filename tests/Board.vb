@@ -21,6 +21,8 @@ Public MustInherit Class Board
         Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
         Db.SaveConfig("Planning_Lissage", "0")
         GlobalFunctions.CurrentDr = Nothing : GlobalFunctions.DrInCopy = Nothing
+        GlobalFunctions.Tasks = Nothing : GlobalFunctions.Ressources = Nothing : GlobalFunctions.SecondRessources = Nothing
+        GlobalFunctions.Calendar = Nothing : GlobalFunctions.LinkTasks = Nothing : GlobalFunctions.LinkTasksRessources = Nothing
         ' A new process: no start date yet, as the timeline waits for one.
         GetType(GlobalFunctions).GetField("_StartDate", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Date.MinValue)
     End Sub
