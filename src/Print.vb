@@ -10,7 +10,11 @@ Public Class Print
         _Rg = Rg
         _Tl = Tl
 
-        Me.Pd.PrinterSettings.PrinterName = "TOSHIBA e-STUDIO2820C-05376997"
+        ' Mono throws when the named printer is not installed (.NET leaves the settings invalid); the
+        ' preview renders all the same.
+        Try : Me.Pd.PrinterSettings.PrinterName = "TOSHIBA e-STUDIO2820C-05376997"
+        Catch ex As NullReferenceException
+        End Try
         Me.Pd.PrinterSettings.DefaultPageSettings.Landscape = True
         ' Margins are in hundredths of an inch; with OriginAtMargins set on Pd, the coordinates
         ' drawn below start at this margin corner.
