@@ -17,15 +17,27 @@ Public MustInherit Class Board
     Protected Host As Form
     Protected Gv As GlobalView
 
+    ''' <summary>The control's settings as a new process has them, before any test changed one.</summary>
+    Private Shared ReadOnly Defaults As Dictionary(Of FieldInfo, Object) = Settings.ToDictionary(Function(f) f, Function(f) f.GetValue(Nothing))
+    ''' <summary>The answers to the modal boxes that the test expects, in order.</summary>
+    Private ReadOnly Expected As New Queue(Of Action(Of Form))
+    Private ReadOnly Unexpected As New List(Of String)
+    Private ReadOnly Watch As New Windows.Forms.Timer With {.Interval = 100}
+
     Protected Sub New()
         Thread.CurrentThread.CurrentCulture = New CultureInfo("fr-FR")
         Db.SaveConfig("Planning_Lissage", "0")
-        GlobalFunctions.CurrentDr = Nothing : GlobalFunctions.DrInCopy = Nothing
-        GlobalFunctions.Tasks = Nothing : GlobalFunctions.Ressources = Nothing : GlobalFunctions.SecondRessources = Nothing
-        GlobalFunctions.Calendar = Nothing : GlobalFunctions.LinkTasks = Nothing : GlobalFunctions.LinkTasksRessources = Nothing
-        ' A new process: no start date yet, as the timeline waits for one.
-        GetType(GlobalFunctions).GetField("_StartDate", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Date.MinValue)
+        ' A new process: no start date, no tables, the default zoom, widths and colours.
+        For Each F In Settings()
+            F.SetValue(Nothing, Defaults(F))
+        Next
+        AddHandler Watch.Tick, AddressOf WatchModal
+        Watch.Start()
     End Sub
+
+    Private Shared Function Settings() As IEnumerable(Of FieldInfo)
+        Return GetType(GlobalFunctions).GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic).Where(Function(f) Not f.IsLiteral)
+    End Function
 
     Protected Function Exec(ByVal Sql As String, ByVal ParamArray Values() As Object) As Object
         Return Db.Execute(Sql, Values)
@@ -54,7 +66,7 @@ Public MustInherit Class Board
         Return GlobalFunctions.Tasks.Select("ID = " & Id.ToString).FirstOrDefault
     End Function
 
-    ''' <summary>Shows the board in a form, as the example does, and loads the planning.</summary>
+    ''' <summary>Shows the board in a form that loads the planning as it opens, as the example does.</summary>
     Protected Sub Open()
         Host = New Form With {.ClientSize = New Size(1400, 850), .KeyPreview = True}
         Gv = New GlobalView With {.Dock = DockStyle.Fill}
@@ -62,8 +74,8 @@ Public MustInherit Class Board
         For Each T As ToolStrip In Gv.GetTS
             T.Visible = True : T.Dock = DockStyle.Top : Host.Controls.Add(T)
         Next
+        AddHandler Host.Load, Sub() Gv.LoadData(ConnectionString, Pols, Name)
         Host.Show()
-        Gv.LoadData(ConnectionString, Pols, Name)
         Pump()
     End Sub
 
@@ -75,22 +87,27 @@ Public MustInherit Class Board
     End Sub
 
     ''' <summary>Answers the next modal dialog: Act gets it once it is shown.</summary>
-    Protected Shared Sub OnDialog(ByVal Act As Action(Of Form))
-        Dim T As New Windows.Forms.Timer With {.Interval = 100}
-        AddHandler T.Tick, Sub()
-                               For Each F As Form In Application.OpenForms
-                                   If F.Modal AndAlso F.Visible Then
-                                       T.Stop() : T.Dispose()
-                                       Act(F)
-                                       Exit Sub
-                                   End If
-                               Next
-                           End Sub
-        T.Start()
+    Protected Sub OnDialog(ByVal Act As Action(Of Form))
+        Expected.Enqueue(Act)
+    End Sub
+
+    ''' <summary>
+    ''' The innermost modal box gets the next expected answer. A box that no answer awaits (one that its
+    ''' answer left open too) is closed and recorded, so that the test fails instead of waiting on it.
+    ''' </summary>
+    Private Sub WatchModal(ByVal sender As Object, ByVal e As EventArgs)
+        Dim F = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(x) x.Modal AndAlso x.Visible)
+        If F Is Nothing Then Exit Sub
+        If Expected.Count > 0 Then
+            Expected.Dequeue()(F)
+        Else
+            Unexpected.Add(F.Text & ": " & String.Join(" ", F.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+            F.DialogResult = DialogResult.Cancel
+        End If
     End Sub
 
     ''' <summary>Answers the next modal dialog with the button that gives R.</summary>
-    Protected Shared Sub Answer(ByVal R As DialogResult)
+    Protected Sub Answer(ByVal R As DialogResult)
         OnDialog(Sub(F) Press(F, R))
     End Sub
 
@@ -118,6 +135,9 @@ Public MustInherit Class Board
     End Function
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Watch.Dispose()
+        ' The plane's tooltip is a window of its own: it stays on the screen once its form is gone.
+        If Gv IsNot Nothing Then Gv.Pl.Tp.Dispose()
         If Host IsNot Nothing Then Host.Dispose()
         Exec("DELETE FROM PLANNING_LIEN_TACHES WHERE ID_DEPART IN (SELECT ID FROM PLANNING_TACHES WHERE PLANNING = @p0)", Name)
         For Each T In {"PLANNING_TACHES", "PLANNING_RESSOURCES", "PLANNING_CALENDRIERS", "PLANNING_PERIODES_NON_TRAVAILLEES", "PLANNING_LIEN_TACHES_RESSOURCES"}
@@ -125,5 +145,6 @@ Public MustInherit Class Board
         Next
         Exec("DELETE FROM POLY_CONFIG WHERE CLE LIKE @p0", "%" & Name & "%")
         Db.SaveConfig("Planning_Lissage", "0")
+        Assert.True(Unexpected.Count = 0, "Boxes that no answer awaited: " & String.Join(" | ", Unexpected))
     End Sub
 End Class

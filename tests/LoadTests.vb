@@ -31,11 +31,11 @@ Public Class LoadTests
     Public Sub NoResourceShowsTheMessage()
         Dim Shown As String = Nothing
         OnDialog(Sub(F)
-                     Shown = String.Join(" ", F.Controls.Cast(Of Control).Select(Function(c) c.Text)) & F.Text
+                     Shown = F.Text
                      Press(F, DialogResult.OK)
                  End Sub)
         Open()
         Assert.Equal(0, GlobalFunctions.Ressources.Rows.Count)
-        Assert.NotNull(Shown)
+        Assert.Equal("Polymorphe 2.0", Shown) ' the message's own title, not an error box's
     End Sub
 End Class

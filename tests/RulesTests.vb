@@ -86,7 +86,13 @@ Public Class RulesTests
         Using P As New Print(GlobalFunctions.Pl, GlobalFunctions.Rg, GlobalFunctions.Tl), Bmp As New Bitmap(1200, 200), G = Graphics.FromImage(Bmp)
             Dim R As New Rectangle(0, 0, 1200, 200)
             P.GetType.GetMethod("Pd_PrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P, {P.Pd, New Printing.PrintPageEventArgs(G, R, R, Nothing)})
-            Assert.Equal(GlobalFunctions.Color_TimLineBackGround.ToArgb, Bmp.GetPixel(5, 40).ToArgb)
+            ' Below its title, the page holds the timeline's own image, pixel for pixel, from y 30.
+            Dim Img = CType(GlobalFunctions.Tl.ImgPl, Bitmap)
+            For y = 0 To Math.Min(Img.Height, R.Height - 30) - 1 Step 3
+                For x = 0 To Math.Min(Img.Width, R.Width) - 1 Step 7
+                    Assert.Equal(Img.GetPixel(x, y).ToArgb, Bmp.GetPixel(x, y + 30).ToArgb)
+                Next
+            Next
         End Using
     End Sub
 End Class
