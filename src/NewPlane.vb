@@ -599,7 +599,7 @@ Public Class NewPlane
             End If
             g.DrawRectangle(PBorder, LRect)
             ' AVANCEMENT is a fraction. On a 200 px bar, 0.25 gives a 50 px progress strip.
-            If IsNull(Dr("AVANCEMENT"), 0) > 0 Then g.FillRectangle(New SolidBrush(AvctColor), New Rectangle(2 + x, LRect.Height - 12, w * Dr("AVANCEMENT"), 10))
+            If IsNull(Dr("AVANCEMENT"), 0) > 0 Then g.FillRectangle(New SolidBrush(AvctColor), New Rectangle(2 + x, LRect.Bottom - 12, w * Dr("AVANCEMENT"), 10))
             If w > 10 Then
                 Dim sAlert = g.MeasureString(IsNull(Dr("ALERTE"), ""), FAlertTask, w)
                 ' The title width leaves room for the alert text, which is drawn right-aligned on

@@ -7,7 +7,8 @@ Public Class LoadTests
     Public Sub LoadShowsResourcesTasksAndCapacityCharge()
         AddRessource("A", 1) : AddRessource("B", 2) : AddRessource("S", 3, Secondary:=1) : AddCalendar()
         Dim T1 = AddTask("A", "Tâche 1", Monday.AddHours(8), 240)
-        AddTask("B", "Tâche 2", Monday.AddDays(1).AddHours(8), 120)
+        Dim T2 = AddTask("B", "Tâche 2", Monday.AddDays(1).AddHours(8), 120)
+        Exec("UPDATE PLANNING_TACHES SET AVANCEMENT = 0.5 WHERE ID = @p0", T2)
         AddTask("B", "Pas planifiée", Nothing, 60, Unplanned:=1)
         Exec("INSERT INTO PLANNING_PERIODES_NON_TRAVAILLEES (PLANNING, RESSOURCE, DEBUT, FIN) VALUES (@p0, 'B', @p1, @p2)", Name, Monday.AddHours(8), Monday.AddHours(12))
         Open()
@@ -25,6 +26,12 @@ Public Class LoadTests
         Assert.Equal(GlobalFunctions.Pl.GetXFromDate(Monday.AddHours(8)), CInt(R("x")))
         Assert.Equal(GlobalFunctions.DepTask, CInt(R("y")))
         Assert.Equal(Monday.AddHours(12), CDate(R("FIN")))
+        ' The progress strip lies at the bottom of its own bar, on the second row too.
+        Gv.TS_Zoom.SelectedItem = "Heure" : Gv.ShowTaskById(T2)
+        R = Loaded(T2)
+        Using Img = CType(GlobalFunctions.Pl.GetImage(0, GlobalFunctions.Pl.Width), Bitmap)
+            Assert.Equal(GlobalFunctions.AvctColor.ToArgb, Img.GetPixel(CInt(R("x")) - GlobalFunctions.Pl.HorizontalScroll.Value + 4, CInt(R("y")) + CInt(R("h")) - 7 - GlobalFunctions.Pl.VerticalScroll.Value).ToArgb)
+        End Using
     End Sub
 
     <Fact>
