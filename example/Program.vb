@@ -25,8 +25,7 @@ Public Class HostForm
         _ConnectionString = ConnectionString
         _Planning = PlanningName
         Text = "Planning " & PlanningName
-        ClientSize = New Size(1400, 850)
-        KeyPreview = True
+        ClientSize = New Size(1560, 880)
         Pols.CurrentPolymorphe = New PolymorpheRévolution.Polymorphe(New PolyData.PolyData(ConnectionString), "PLANNING_TACHES", "PLANNING_TACHES",
             "SELECT ID, DESIGNATION, DUREE, NON_PLANIFIEE FROM PLANNING_TACHES WHERE PLANNING = @p0 AND NON_PLANIFIEE = 1 ORDER BY ID", PlanningName) With {.Dock = DockStyle.Right, .Width = 330}
         Controls.Add(Gv)
@@ -44,8 +43,9 @@ Public Class HostForm
         Gv.LoadData(_ConnectionString, Pols, _Planning)
     End Sub
 
-    Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
-        Gv.All_KeyDown(e)
-        MyBase.OnKeyDown(e)
-    End Sub
+    ' Every key pressed in the window, arrows too: WinForms takes those as dialog keys before any KeyDown.
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        Gv.All_KeyDown(New KeyEventArgs(keyData))
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
 End Class

@@ -453,6 +453,7 @@ Partial Class GlobalView
         Me.TS_Search.Font = New System.Drawing.Font("Segoe UI", 14.0!)
         Me.TS_Search.Name = "TS_Search"
         Me.TS_Search.Size = New System.Drawing.Size(150, 75)
+        Me.TS_Search.TextBox.MinimumSize = New System.Drawing.Size(Me.TS_Search.Width, 0) ' Mono gives an empty ToolStripTextBox no width
         '
         'Ts_LblSearch
         '

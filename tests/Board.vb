@@ -68,7 +68,7 @@ Public MustInherit Class Board
 
     ''' <summary>Shows the board in a form that loads the planning as it opens, as the example does.</summary>
     Protected Sub Open()
-        Host = New Form With {.ClientSize = New Size(1400, 850), .KeyPreview = True}
+        Host = New Form With {.ClientSize = New Size(1560, 880)}
         Gv = New GlobalView With {.Dock = DockStyle.Fill}
         Host.Controls.Add(Gv)
         For Each T As ToolStrip In Gv.GetTS

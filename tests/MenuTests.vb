@@ -138,6 +138,8 @@ Public Class MenuTests
         Exec("UPDATE PLANNING_TACHES SET DUREE = 30 WHERE ID = @p0", A)
         Gv.Polymorphe_CellValidated(P, New PolymorpheRévolution.PolEventValidating)
         Assert.Equal(Monday.AddHours(8).AddMinutes(30), CDate(Loaded(A)("FIN")))
+        Assert.Equal(GlobalFunctions.Pl.GetXFromDate(Monday.AddHours(8)), CInt(Loaded(A)("x"))) ' its layout kept
+        GlobalFunctions.Pl.Refresh() : Pump() ' and the board paints it with no box
         Gv.Polymorphe_AfterDelete(P, EventArgs.Empty)
     End Sub
 

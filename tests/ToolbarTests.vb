@@ -168,6 +168,7 @@ Public Class ToolbarTests
 
     <Fact>
     Public Sub RechercheGreysOthersAndMasquerHidesThem()
+        Assert.Equal(150, Gv.TS_Search.Bounds.Width) ' the box to type in, at its designed width
         Gv.Ts_LblSearch.SelectedIndex = 1
         Gv.TS_Search.Text = "URG"
         Assert.False(CBool(Loaded(A)("Inactive")))

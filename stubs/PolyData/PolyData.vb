@@ -35,13 +35,16 @@ Namespace PolyData
 
         ''' <summary>Runs a query (values as @p0, @p1...) into Dt, or into a new table when Dt is Nothing.</summary>
         Friend Function Fill(ByVal Sql As String, ByVal TableName As String, ByVal Dt As DataTable, ByVal ParamArray Values() As Object) As DataTable
-            If Dt Is Nothing Then Dt = New DataTable(If(TableName, "Table"))
+            Dim Read As New DataTable(If(TableName, "Table"))
             Using Cn As New NpgsqlConnection(_ConnectionString)
                 Cn.Open()
                 Using Da As New NpgsqlDataAdapter(Command(Cn, Sql, Values))
-                    Da.Fill(Dt)
+                    Da.Fill(Read)
                 End Using
             End Using
+            ' A table filled again is refreshed in place: its rows take the columns read and keep the
+            ' others (the board's layout), which DataAdapter.Fill would set to DBNull.
+            If Dt Is Nothing Then Dt = Read Else Dt.Merge(Read)
             ' Keyed by ID, so a table filled again refreshes its rows instead of doubling them.
             If Dt.PrimaryKey.Length = 0 AndAlso Dt.Columns.Contains("ID") Then
                 Try : Dt.PrimaryKey = New DataColumn() {Dt.Columns("ID")}

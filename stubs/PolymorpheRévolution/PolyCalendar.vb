@@ -3,7 +3,8 @@
 Namespace PolymorpheRévolution
     Public Class PolyCalendar
         Inherits Form
-        Public ReadOnly Calendar As New MonthCalendar With {.MaxSelectionCount = 1, .Location = New Point(10, 10)}
+        ' Mono draws every day of the month in one spot unless the calendar's font is 8 points.
+        Public ReadOnly Calendar As New MonthCalendar With {.MaxSelectionCount = 1, .Location = New Point(10, 10), .Font = New Font(DefaultFont.FontFamily, 8)}
 
         Public Sub New()
             FormBorderStyle = FormBorderStyle.FixedDialog
