@@ -42,7 +42,6 @@ Public Class MenuTests
         GlobalFunctions.Calage = 30
         PointerAt(Monday.AddHours(15).AddMinutes(20), "R1")
         Gv.All_KeyDown(New KeyEventArgs(Keys.Insert))
-        GlobalFunctions.Calage = 0
         Assert.Equal(Monday.AddHours(15).AddMinutes(30), CDate(Added()("DEBUT")))
     End Sub
 

@@ -74,7 +74,6 @@ Public Class MouseTests
         Assert.Equal(Monday.AddHours(13).AddMinutes(30), CDate(Task(C)("DEBUT")))
         DragTo(At(Monday.AddHours(13).AddMinutes(40), "R2"), At(Monday.AddHours(5), "R2"))
         Assert.Equal(Monday.AddHours(8), CDate(Task(C)("DEBUT")))
-        GlobalFunctions.StopStart = False : GlobalFunctions.Calage = 0
     End Sub
 
     <Fact>

@@ -72,7 +72,6 @@ Public Class ToolbarTests
         Assert.Contains("<RowHeight>60</RowHeight>", Config("Journée"))
         Assert.Contains("<Calage>15</Calage>", Config("Journée"))
         Assert.Equal(60 - 2 * GlobalFunctions.DepTask, CInt(Loaded(A)("h")))
-        GlobalFunctions.Calage = 0
     End Sub
 
     <Fact>
@@ -88,7 +87,6 @@ Public Class ToolbarTests
         Assert.Contains("<DepTask>7</DepTask>", Config())
         Assert.Contains("<StopEnd>True</StopEnd>", Config())
         Assert.Equal(7, CInt(Loaded(A)("y")))
-        GlobalFunctions.DepTask = 5 : GlobalFunctions.StopEnd = False : GlobalFunctions.Color_BackGround = Color.White
     End Sub
 
     <Fact>
