@@ -134,6 +134,7 @@ Partial Class GlobalView
         Me.DTP_CH2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.DTP_CH2.CustomFormat = "dd/MM/yy"
         Me.DTP_CH2.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DTP_CH2.CalendarFont = New System.Drawing.Font("Microsoft Sans Serif", 8.0!) ' Mono draws the dropdown's days only at 8 points
         Me.DTP_CH2.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DTP_CH2.Location = New System.Drawing.Point(286, 33)
         Me.DTP_CH2.Name = "DTP_CH2"
@@ -145,6 +146,7 @@ Partial Class GlobalView
         Me.DTP_CH1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.DTP_CH1.CustomFormat = "dd/MM/yy"
         Me.DTP_CH1.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.DTP_CH1.CalendarFont = New System.Drawing.Font("Microsoft Sans Serif", 8.0!) ' Mono draws the dropdown's days only at 8 points
         Me.DTP_CH1.Format = System.Windows.Forms.DateTimePickerFormat.Custom
         Me.DTP_CH1.Location = New System.Drawing.Point(286, 5)
         Me.DTP_CH1.Name = "DTP_CH1"

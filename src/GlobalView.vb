@@ -885,7 +885,9 @@ Public Class GlobalView
     Private Sub Ts_LblSearch_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Ts_LblSearch.MouseDown
         ' This hit area, 10 pixels from the left edge and in the bottom 20 pixels, is the
         ' "Masquer" box drawn in Ts_LblSearch_Paint. Both must move together.
-        If e.X <= 10 And e.Y > Ts_LblSearch.Height - 20 Then
+        ' Mono hands a ToolStripItem's MouseDown the ToolStrip's coordinates, where .NET hands it the item's.
+        Dim P As Point = If(Type.GetType("Mono.Runtime") Is Nothing, e.Location, e.Location - CType(Ts_LblSearch.Bounds.Location, Size))
+        If P.X <= 10 And P.Y > Ts_LblSearch.Height - 20 Then
             ' FilterInvisible selects between hiding non-matching tasks and showing them on a
             ' white background.
             GlobalFunctions.FilterInvisible = Not GlobalFunctions.FilterInvisible

@@ -167,16 +167,28 @@ Public Class ToolbarTests
     <Fact>
     Public Sub RechercheGreysOthersAndMasquerHidesThem()
         Assert.Equal(150, Gv.TS_Search.Bounds.Width) ' the box to type in, at its designed width
+        Gv.TS_Zoom.SelectedItem = "Heure" ' bars wide enough to look into
         Gv.Ts_LblSearch.SelectedIndex = 1
         Gv.TS_Search.Text = "URG"
         Assert.False(CBool(Loaded(A)("Inactive")))
         Assert.True(CBool(Loaded(B)("Inactive")))
-        Dim Before = GlobalFunctions.FilterInvisible
-        GetType(ToolStripItem).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Gv.Ts_LblSearch, {New MouseEventArgs(MouseButtons.Left, 1, 5, Gv.Ts_LblSearch.Height - 10, 0)})
-        Assert.NotEqual(Before, GlobalFunctions.FilterInvisible)
+        Assert.Equal(Color.Snow.ToArgb, Pixel(B))
+        ' A click on the Masquer box, as the toolbar hands it on to the item.
+        Dim Box = Gv.Ts_LblSearch.Bounds
+        Mouse(Gv.TS, "MouseMove", Box.X + 5, Box.Bottom - 10) : Mouse(Gv.TS, "MouseDown", Box.X + 5, Box.Bottom - 10)
+        Assert.True(GlobalFunctions.FilterInvisible)
+        Assert.NotEqual(Color.Snow.ToArgb, Pixel(B))
         Gv.TS_Search.Text = ""
         Assert.False(CBool(Loaded(B)("Inactive")))
     End Sub
+
+    ''' <summary>The board's pixel inside a task's bar, near its top left corner.</summary>
+    Private Function Pixel(ByVal Id As Integer) As Integer
+        Dim R = Loaded(Id)
+        Using Img = CType(GlobalFunctions.Pl.GetImage(0, GlobalFunctions.Pl.Width), Bitmap)
+            Return Img.GetPixel(CInt(R("x")) - GlobalFunctions.Pl.HorizontalScroll.Value + 2, CInt(R("y")) - GlobalFunctions.Pl.VerticalScroll.Value + 2).ToArgb
+        End Using
+    End Function
 
     <Fact>
     Public Sub FiltrerRessourcesReloadsAndIsSavedPerPlanning()
