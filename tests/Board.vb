@@ -134,6 +134,14 @@ Public MustInherit Class Board
         Return New Point(GlobalFunctions.Pl.GetXFromDate(D) - GlobalFunctions.Pl.HorizontalScroll.Value + 2, GlobalFunctions.Rg.GetyPosition(Ressource) - GlobalFunctions.Pl.VerticalScroll.Value + 10)
     End Function
 
+    ''' <summary>The board's pixel at Dx, Dy from the top left corner of a task's bar.</summary>
+    Protected Function Pixel(ByVal Id As Integer, ByVal Dx As Integer, ByVal Dy As Integer) As Integer
+        Dim R = Loaded(Id)
+        Using Img = CType(GlobalFunctions.Pl.GetImage(0, GlobalFunctions.Pl.Width), Bitmap)
+            Return Img.GetPixel(CInt(R("x")) - GlobalFunctions.Pl.HorizontalScroll.Value + Dx, CInt(R("y")) - GlobalFunctions.Pl.VerticalScroll.Value + Dy).ToArgb
+        End Using
+    End Function
+
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         Watch.Dispose()
         ' The plane's tooltip is a window of its own: it stays on the screen once its form is gone.

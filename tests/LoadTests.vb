@@ -28,10 +28,7 @@ Public Class LoadTests
         Assert.Equal(Monday.AddHours(12), CDate(R("FIN")))
         ' The progress strip lies at the bottom of its own bar, on the second row too.
         Gv.TS_Zoom.SelectedItem = "Heure" : Gv.ShowTaskById(T2)
-        R = Loaded(T2)
-        Using Img = CType(GlobalFunctions.Pl.GetImage(0, GlobalFunctions.Pl.Width), Bitmap)
-            Assert.Equal(GlobalFunctions.AvctColor.ToArgb, Img.GetPixel(CInt(R("x")) - GlobalFunctions.Pl.HorizontalScroll.Value + 4, CInt(R("y")) + CInt(R("h")) - 7 - GlobalFunctions.Pl.VerticalScroll.Value).ToArgb)
-        End Using
+        Assert.Equal(GlobalFunctions.AvctColor.ToArgb, Pixel(T2, 4, CInt(Loaded(T2)("h")) - 7))
     End Sub
 
     <Fact>

@@ -172,23 +172,15 @@ Public Class ToolbarTests
         Gv.TS_Search.Text = "URG"
         Assert.False(CBool(Loaded(A)("Inactive")))
         Assert.True(CBool(Loaded(B)("Inactive")))
-        Assert.Equal(Color.Snow.ToArgb, Pixel(B))
+        Assert.Equal(Color.Snow.ToArgb, Pixel(B, 2, 2))
         ' A click on the Masquer box, as the toolbar hands it on to the item.
         Dim Box = Gv.Ts_LblSearch.Bounds
         Mouse(Gv.TS, "MouseMove", Box.X + 5, Box.Bottom - 10) : Mouse(Gv.TS, "MouseDown", Box.X + 5, Box.Bottom - 10)
         Assert.True(GlobalFunctions.FilterInvisible)
-        Assert.NotEqual(Color.Snow.ToArgb, Pixel(B))
+        Assert.NotEqual(Color.Snow.ToArgb, Pixel(B, 2, 2))
         Gv.TS_Search.Text = ""
         Assert.False(CBool(Loaded(B)("Inactive")))
     End Sub
-
-    ''' <summary>The board's pixel inside a task's bar, near its top left corner.</summary>
-    Private Function Pixel(ByVal Id As Integer) As Integer
-        Dim R = Loaded(Id)
-        Using Img = CType(GlobalFunctions.Pl.GetImage(0, GlobalFunctions.Pl.Width), Bitmap)
-            Return Img.GetPixel(CInt(R("x")) - GlobalFunctions.Pl.HorizontalScroll.Value + 2, CInt(R("y")) - GlobalFunctions.Pl.VerticalScroll.Value + 2).ToArgb
-        End Using
-    End Function
 
     <Fact>
     Public Sub FiltrerRessourcesReloadsAndIsSavedPerPlanning()
