@@ -257,6 +257,14 @@ Module GlobalFunctions
                     MZoom = 7 * 24 * 60
                     DZoom = 1
                     FZoom = "dd/MM"
+                Case ZoomType.TwoWeek
+                    MZoom = 14 * 24 * 60
+                    DZoom = 1
+                    FZoom = "dd/MM"
+                Case ZoomType.Month
+                    MZoom = 30 * 24 * 60
+                    DZoom = 1
+                    FZoom = "MMM yyyy"
             End Select
         End Set
     End Property

@@ -718,10 +718,11 @@ Public Class GlobalView
         Select Case e.KeyCode
             ' The host forwards keys here. The handlers it calls do not use sender or e, so
             ' Nothing is passed.
-            Case Keys.Delete : Call Cmnu_DelTask_Click(Nothing, Nothing)
-            Case Keys.Insert : Call Cmnu_AddTask_Click(Nothing, Nothing)
-            Case Keys.Right : If e.Control = True Then Call Cmnu_Right_Click(Nothing, Nothing)
-            Case Keys.Left : If e.Control = True Then Call Cmnu_Left_Click(Nothing, Nothing)
+            ' Read-only blocks the keys of the menu items that it disables.
+            Case Keys.Delete : If Not Planning_ReadOnly Then Call Cmnu_DelTask_Click(Nothing, Nothing)
+            Case Keys.Insert : If Not Planning_ReadOnly Then Call Cmnu_AddTask_Click(Nothing, Nothing)
+            Case Keys.Right : If e.Control = True And Not Planning_ReadOnly Then Call Cmnu_Right_Click(Nothing, Nothing)
+            Case Keys.Left : If e.Control = True And Not Planning_ReadOnly Then Call Cmnu_Left_Click(Nothing, Nothing)
             Case Keys.C : If e.Control = True Then Call Cmnu_Copy_Click(Nothing, Nothing)
             Case Keys.V : If e.Control = True Then Call Cmnu_Paste_Click(Nothing, Nothing)
         End Select
@@ -879,6 +880,7 @@ Public Class GlobalView
             RefreshPlanning()
 
         End If
+        O.Dispose()
     End Sub
 
 #Region "Recherche"
@@ -897,7 +899,8 @@ Public Class GlobalView
     End Sub
 
     Private Sub Ts_LblSearch_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Ts_LblSearch.Paint
-        e.Graphics.DrawString("Recherche sur", New Font("Arial", 12), Brushes.Black, New Point(0, 3))
+        Dim F12 As New Font("Arial", 12), F10 As New Font("Arial", 10)
+        e.Graphics.DrawString("Recherche sur", F12, Brushes.Black, New Point(0, 3))
         Dim R As New Rectangle(2, Ts_LblSearch.Height - 18, 10, 10)
         e.Graphics.DrawRectangle(Pens.Black, R)
         If GlobalFunctions.FilterInvisible Then
@@ -906,7 +909,8 @@ Public Class GlobalView
         Else
             e.Graphics.FillRectangle(Brushes.White, New Rectangle(R.Left + 1, R.Top + 1, R.Width - 2, R.Height - 2))
         End If
-        e.Graphics.DrawString("Masquer", New Font("Arial", 10), Brushes.Black, New Point(14, Ts_LblSearch.Height - 22))
+        e.Graphics.DrawString("Masquer", F10, Brushes.Black, New Point(14, Ts_LblSearch.Height - 22))
+        F12.Dispose() : F10.Dispose()
     End Sub
 
     Private Sub Ts_LblSearch_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Ts_LblSearch.SelectedIndexChanged
@@ -1069,12 +1073,13 @@ Public Class GlobalView
     End Sub
 
     Private Sub Ts_Print_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Ts_Print.Click
-        Dim P As Point = Pl.AutoScrollPosition : Pl.AutoScrollPosition = New Point(0, 0)
+        ' The scroll values, as AutoScrollPosition takes them (it reads them back negative).
+        Dim P As Point = New Point(Pl.HorizontalScroll.Value, Pl.VerticalScroll.Value) : Pl.AutoScrollPosition = New Point(0, 0)
         Dim D1, D2 As Date, Cal As New PolyCalendar
         Cal.SelectedDate = Date.Today : Cal.Text = "Date de début pour l'impression"
-        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D1 = Cal.SelectedDate Else Exit Sub
+        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D1 = Cal.SelectedDate Else Pl.AutoScrollPosition = P : Exit Sub
         Cal.SelectedDate = D1 : Cal.Text = "Date de fin pour l'impression"
-        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D2 = Cal.SelectedDate Else Exit Sub
+        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D2 = Cal.SelectedDate Else Pl.AutoScrollPosition = P : Exit Sub
         Dim x1, x2, Wd, hd As Integer, HHead As Integer = 80
         ' The end date is made inclusive by measuring up to the start of the next day.
         x1 = Pl.GetXFromDate(D1) : x2 = Pl.GetXFromDate(D2.AddDays(1))
@@ -1099,6 +1104,7 @@ Public Class GlobalView
         ' then opened.
         Dim AdrImg As String = IO.Path.Combine(Application.StartupPath, "Planning.jpg")
         BMP.Save(AdrImg, Imaging.ImageFormat.Jpeg)
+        Graph.Dispose() : BMP.Dispose()
         Pl.AutoScrollPosition = P
         Call PolymorpheRévolution.GlobalFunctions.FollowHyperLink(AdrImg)
     End Sub

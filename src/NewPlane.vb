@@ -302,7 +302,7 @@ Public Class NewPlane
     End Sub
     Private Function GetLink(ByVal x As Integer, ByVal y As Integer) As DataRow
         ' Returns the first stored segment whose box, widened by 3 px on each side, contains the
-        ' point.
+        ' point. DrawLine stores each box with x <= x1 and y <= y1.
         Dim L = DtLinks.Select("x - 3 <= " & x.ToString & " AND x1 + 3 >= " & x.ToString & " AND y - 3 <= " & y.ToString & " AND y1 + 3 >= " & y.ToString)
         If L.Length > 0 Then
             Return L(0)
@@ -338,28 +338,27 @@ Public Class NewPlane
                     RaiseEvent ResizingCurrentTask()
                 End If
                 If isDragging Then
-                    ' The drag lift is undone before the event is raised, so handlers see the real
-                    ' y and h.
-                    CurrentDr("y") -= 20
-                    CurrentDr("h") += 20
+                    ' The drag lift, when a move applied it, is undone before the event is raised, so
+                    ' handlers see the real y and h.
+                    If IsRedimDragging Then CurrentDr("y") -= 20 : CurrentDr("h") += 20
                     IsRedimDragging = False
                     RaiseEvent DraggingCurrentTask()
                 End If
                 ' A link dropped on another task inserts a PLANNING_LIEN_TACHES row with
-                ' CHEVAUCHEMENT 0. The row is read back through IDENT_CURRENT into LinkTasks, where it comes last, and deleted if the
-                ' property dialog is cancelled. Dropping a task on itself creates nothing.
+                ' CHEVAUCHEMENT 0. The inserted row is read back by the insert itself into LinkTasks, where it comes last, and deleted
+                ' if the property dialog is cancelled. Dropping a task on itself creates nothing.
                 If IsLinking And LinkingDr IsNot Nothing Then
                     If LinkingDr Is CurrentDr Then
                     Else
                         Dim LnkForm As New PropertyLink()
                         Dim pd As New PolyData.PolyData(ConnectionString)
-                        pd.ExecuteQuery("INSERT PLANNING_LIEN_TACHES(ID_DEPART, ID_ARRIVEE, CHEVAUCHEMENT) SELECT " & CurrentDr("ID").ToString & "," & LinkingDr("ID").ToString & ",0", False, 0)
-                        Dim Dref = pd.GetDataQuery("SELECT * FROM PLANNING_LIEN_TACHES WHERE ID = IDENT_CURRENT('PLANNING_LIEN_TACHES')", "PLANNING_LIEN_TACHES", True, False, False, LinkTasks).AsEnumerable.LastOrDefault
+                        Dim Dref = pd.GetDataQuery("INSERT PLANNING_LIEN_TACHES(ID_DEPART, ID_ARRIVEE, CHEVAUCHEMENT) OUTPUT INSERTED.* SELECT " & CurrentDr("ID").ToString & "," & LinkingDr("ID").ToString & ",0", "PLANNING_LIEN_TACHES", True, False, False, LinkTasks).AsEnumerable.LastOrDefault
                         LnkForm.LoadData(Dref)
                         If LnkForm.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                             Dref.Delete()
                             pd.SaveDatarow(Dref, False, 0, "")
                         End If
+                        LnkForm.Dispose()
                     End If
                 End If
                 ' The flags are reset only after the events are raised, so handlers still see
@@ -452,8 +451,11 @@ Public Class NewPlane
         If BackInFront = False Then
             G.DrawImage(ImgBg, New Point(0 - Me.HorizontalScroll.Value, 0 - Me.VerticalScroll.Value))
         Else
+            ' The fill and the grid are in content coordinates, so they are shifted by the scroll as the image is.
+            G.TranslateTransform(-Me.HorizontalScroll.Value, -Me.VerticalScroll.Value)
             G.FillRectangle(New SolidBrush(Color_BackGround), 0, 0, ImgBg.Width, MH)
             GridPaint(G, Sd, MH)
+            G.TranslateTransform(Me.HorizontalScroll.Value, Me.VerticalScroll.Value)
         End If
         G.DrawLine(New Pen(Brushes.Red, 3), GetXFromDate(Now) - Me.HorizontalScroll.Value - 1, 0, GetXFromDate(Now) - Me.HorizontalScroll.Value - 1, MH)
         ' T holds the latest FIN seen for the current resource and restarts at 1900 for each new
@@ -524,6 +526,7 @@ Public Class NewPlane
             Next
         End If
         If BackInFront = False Then GridPaint(G, Sd, MH)
+        G.Dispose()
     End Sub
 
     Private Sub GridPaint(ByVal G As Graphics, ByVal Sd As Date, ByVal MH As Integer)
@@ -671,8 +674,9 @@ Public Class NewPlane
     End Sub
     Private Sub DrawLine(ByVal G As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal IdStart As Integer, ByVal IdEnd As Integer)
         Dim p As New Pen(If(IdStart = IdLinkClic, Brushes.Orange, Brushes.SteelBlue), 5)
-        DtLinks.Rows.Add(New Object() {x, y, x1, y1, IdStart, IdEnd})
+        DtLinks.Rows.Add(New Object() {Math.Min(x, x1), Math.Min(y, y1), Math.Max(x, x1), Math.Max(y, y1), IdStart, IdEnd})
         G.DrawLine(p, x - Me.HorizontalScroll.Value, y - Me.VerticalScroll.Value, x1 - Me.HorizontalScroll.Value, y1 - Me.VerticalScroll.Value)
+        p.Dispose()
     End Sub
     ''' <summary>
     ''' Follows the first incoming link back to the task that starts the chain. When a link's
@@ -835,6 +839,7 @@ Public Class NewPlane
         Dim r As New Region(New Rectangle(Startx, 0, EndX - Startx, bm.Height))
         g.Clip = r
         DrawImage(g)
+        g.Dispose() : r.Dispose()
         Return bm
 
     End Function

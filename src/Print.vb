@@ -15,20 +15,24 @@ Public Class Print
         Try : Me.Pd.PrinterSettings.PrinterName = "TOSHIBA e-STUDIO2820C-05376997"
         Catch ex As NullReferenceException
         End Try
-        Me.Pd.PrinterSettings.DefaultPageSettings.Landscape = True
+        ' The document's own page settings: PrinterSettings.DefaultPageSettings hands a new copy each time.
+        Me.Pd.DefaultPageSettings.Landscape = True
         ' Margins are in hundredths of an inch; with OriginAtMargins set on Pd, the coordinates
         ' drawn below start at this margin corner.
-        Me.Pd.PrinterSettings.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(20, 20, 20, 20)
-        Me.Pd.PrinterSettings.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("A3", 0, 0)
+        Me.Pd.DefaultPageSettings.Margins = New System.Drawing.Printing.Margins(20, 20, 20, 20)
+        ' A3 is 297 x 420 mm, in hundredths of an inch.
+        Me.Pd.DefaultPageSettings.PaperSize = New System.Drawing.Printing.PaperSize("A3", 1169, 1654)
 
     End Sub
 
     Private Sub Pd_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles Pd.PrintPage
 
         Dim Titre As String = "Planning du " + Planning.GlobalFunctions.StartDate.ToString("dd/MM/yy") + " au " + Planning.GlobalFunctions.LastDate.ToString("dd/MM/yy")
-        e.Graphics.DrawString(Titre, New Font("Arial", 14), Brushes.Black, New Point(0, 0))
-        e.Graphics.FillRectangle(Brushes.Black, New Rectangle(0, 10, GlobalFunctions.Tl.Bounds.Width, GlobalFunctions.Tl.Bounds.Height))
-        ' The image starts at y 30 so it sits below the title drawn at the top.
+        Dim F As New Font("Arial", 14)
+        e.Graphics.DrawString(Titre, F, Brushes.Black, New Point(0, 0))
+        F.Dispose()
+        ' The background and the image start at y 30 so they sit below the title drawn at the top.
+        e.Graphics.FillRectangle(Brushes.Black, New Rectangle(0, 30, GlobalFunctions.Tl.Bounds.Width, GlobalFunctions.Tl.Bounds.Height))
         e.Graphics.DrawImage(GlobalFunctions.Tl.ImgPl, New Point(0, 30))
 
     End Sub

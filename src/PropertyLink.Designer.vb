@@ -123,6 +123,7 @@ Partial Class PropertyLink
         'NUD_Chvt
         '
         Me.NUD_Chvt.Location = New System.Drawing.Point(228, 474)
+        Me.NUD_Chvt.Minimum = New Decimal(New Integer() {100, 0, 0, -2147483648})
         Me.NUD_Chvt.Name = "NUD_Chvt"
         Me.NUD_Chvt.Size = New System.Drawing.Size(100, 30)
         Me.NUD_Chvt.TabIndex = 15

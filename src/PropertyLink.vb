@@ -21,7 +21,7 @@ Public Class PropertyLink
         Lbl_T1.Text = DatarowP("DESIGNATION") + vbNewLine + "Ressource : " + DatarowP("RESSOURCE")
         Lbl_T2.Text = DatarowA("DESIGNATION") + vbNewLine + "Ressource : " + DatarowA("RESSOURCE")
         ' The stored overlap is a fraction shown as a percent, so 0.25 shows 25 and -0.1 shows
-        ' -10; a value outside NUD_Chvt's range makes this assignment throw.
+        ' -10 (a wait); a value outside NUD_Chvt's range, -100 to 100, makes this assignment throw.
         NUD_Chvt.Value = Dr("CHEVAUCHEMENT") * 100
 
     End Sub

@@ -114,6 +114,7 @@ Public Class RessourceGrid
                 Dim s1 As SizeF = G.MeasureString("!", FAttention)
                 G.DrawString("!", FAttention, Brushes.White, New Point(Width - s1.Width - 10, y + ((h - s1.Height) / 2)))
             End If
+            bg.Dispose() : ECode.Dispose()
             y += h
         Next
 
@@ -127,7 +128,10 @@ Public Class RessourceGrid
     Public Function GetImage() As Image
         Dim b As Image = New Bitmap(Width, If(Pl.VerticalScroll.Maximum > Pl.Height, Pl.VerticalScroll.Maximum, Pl.Height))
         Dim g As Graphics = Graphics.FromImage(b)
+        ' The whole height is drawn, so the scroll offset that DrawImage takes off is given back.
+        g.TranslateTransform(0, Pl.VerticalScroll.Value)
         DrawImage(g)
+        g.Dispose()
         Return b
     End Function
 End Class

@@ -47,9 +47,8 @@ Public Class TimeLine
         G.DrawLine(New Pen(Brushes.Red, 3), x - 1, Height - 10, x - 1, Height)
 
         Dim dNow As Date = StartDate
-        ' Moves to the Monday of StartDate's week; a Sunday (DayOfWeek 0) moves forward one day to
-        ' the next Monday.
-        Dim MyDate As Date = dNow.AddDays(-dNow.DayOfWeek + 1)
+        ' Moves back to the Monday of StartDate's week; a Sunday (DayOfWeek 0) moves back six days.
+        Dim MyDate As Date = dNow.AddDays(-((CInt(dNow.DayOfWeek) + 6) Mod 7))
 
         dNow = MyDate.Date
         Dim EndDate As Date = Pl.GetDateFromX(ImgPl.Width)
@@ -63,15 +62,18 @@ Public Class TimeLine
                 ' An end of 00:00 keeps JOUR without the -1, so it means midnight ending that day,
                 ' e.g. JOUR 5 with FIN 00:00 ends on Saturday 00:00.
                 Dim xEnd As Integer = Pl.GetXFromDate(dNow.AddDays(dr.Item("JOUR") - If(CDate(dr.Item("FIN")).Hour = 0 And CDate(dr.Item("FIN")).Minute = 0, 0, 1)).AddHours(CDate(dr.Item("FIN")).Hour).AddMinutes(CDate(dr.Item("FIN")).Minute))
-                G.FillRectangle(New SolidBrush(GetColor(dr.Item("COULEUR"))), New Rectangle(xStart, Height - 30, xEnd - xStart, Height))
+                Dim B As New SolidBrush(GetColor(dr.Item("COULEUR")))
+                G.FillRectangle(B, New Rectangle(xStart, Height - 30, xEnd - xStart, Height))
+                B.Dispose()
             Next
             dNow = dNow.AddDays(7)
         End While
 
         dNow = StartDate
         Dim i As Integer = 0
+        Dim LinePen As New Pen(Color_TimLineLine), LineBrush As New SolidBrush(Color_TimLineLine), MajorPen As New Pen(Color_TimLineLine, 3)
         While i < ImgPl.Width
-            G.DrawLine(New Pen(Color_TimLineLine), i, Height - 10, i, Height)
+            G.DrawLine(LinePen, i, Height - 10, i, Height)
             Select Case Zoom
                 Case ZoomType.Day
                     f = "ddd dd/MM"
@@ -83,7 +85,7 @@ Public Class TimeLine
                     f = "HH:mm"
             End Select
             Dim t As String = dNow.ToString(f)
-            G.DrawString(t, FLine2, New SolidBrush(Color_TimLineLine), i, Height / 2)
+            G.DrawString(t, FLine2, LineBrush, i, Height / 2)
             ' Hidden minutes shrink the step, e.g. ColumnWidth 40, MZoom 60, 15 hidden minutes
             ' gives 30 px.
             i += (ColumnWidth - (GetHiddenMinutes(dNow, MZoom) / MZoom * ColumnWidth))
@@ -105,14 +107,14 @@ Public Class TimeLine
                 Case Else
                     f = dNow.ToString(FZoom)
             End Select
-            G.DrawLine(New Pen(Color_TimLineLine, 3), i - 1, 0, i - 1, 30)
-            G.DrawString(f, FLine1, New SolidBrush(Color_TimLineLine), i, 0)
+            G.DrawLine(MajorPen, i - 1, 0, i - 1, 30)
+            G.DrawString(f, FLine1, LineBrush, i, 0)
             ' Major graduations span DZoom columns, shrunk by their hidden minutes the same way.
-            i += (ColumnWidth * DZoom - (GetHiddenMinutes(dNow, (MZoom * DZoom)) / MZoom * ColumnWidth) * DZoom)
+            i += (ColumnWidth * DZoom - (GetHiddenMinutes(dNow, (MZoom * DZoom)) / MZoom * ColumnWidth))
             dNow = dNow.AddMinutes(MZoom * DZoom)
             If Not View_SaturdaySunday And dNow.DayOfWeek = DayOfWeek.Saturday Then dNow = dNow.AddDays(2)
         End While
-
+        LinePen.Dispose() : LineBrush.Dispose() : MajorPen.Dispose() : G.Dispose()
 
     End Sub
 
@@ -123,6 +125,7 @@ Public Class TimeLine
         Dim r As Region = New Region(New Rectangle(Startx, 0, EndX - Startx, b.Height))
         g.Clip = r
         DrawImage(g)
+        g.Dispose() : r.Dispose()
         Return b
     End Function
 End Class

@@ -20,6 +20,7 @@ Namespace PolyData
         Friend Shared Function ToPostgres(ByVal Sql As String) As String
             Sql = Regex.Replace(Sql, "^\s*EXEC\s+(\w+)\s*(.*)$", "CALL $1($2)", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Sql = Regex.Replace(Sql, "^\s*INSERT\s+(?!INTO\b)", "INSERT INTO ", RegexOptions.IgnoreCase)
+            Sql = Regex.Replace(Sql, "\bOUTPUT\s+INSERTED\.\*\s+(.*)$", "$1 RETURNING *", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Sql = Regex.Replace(Sql, "\bISNULL\s*\(", "COALESCE(", RegexOptions.IgnoreCase)
             Sql = Regex.Replace(Sql, "\bCONVERT\s*\(\s*DATE\s*,\s*([^()]+?)\s*\)", "CAST($1 AS DATE)", RegexOptions.IgnoreCase)
             Return Regex.Replace(Sql, "\(\s*SELECT\s+TOP\s+(\d+)\s+([^()]*)\)", "(SELECT $2 LIMIT $1)", RegexOptions.IgnoreCase)
