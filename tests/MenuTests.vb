@@ -151,6 +151,9 @@ Public Class MenuTests
             Mouse(GlobalFunctions.Pl, "MouseDown", P.X, P.Y) : Pump(450)
             Mouse(GlobalFunctions.Pl, "MouseMove", Q.X, Q.Y) : Mouse(GlobalFunctions.Pl, "MouseUp", Q.X, Q.Y)
             Assert.Equal(Monday.AddHours(8), CDate(Task(A)("DEBUT")))
+            ' The keys of the disabled menu items do nothing either.
+            Gv.All_KeyDown(New KeyEventArgs(Keys.Control Or Keys.Left)) : Gv.All_KeyDown(New KeyEventArgs(Keys.Delete))
+            Assert.Equal(Monday.AddHours(8), CDate(Task(A)("DEBUT")))
             Gv.CMnu.Show(GlobalFunctions.Pl, P)
             Assert.False(Gv.Cmnu_AddTask.Enabled)
             Gv.CMnu.Close()

@@ -44,7 +44,7 @@ Public Class MouseTests
     Private Sub DragTo(ByVal From As Point, ByVal ToPoint As Point)
         Mouse(GlobalFunctions.Pl, "MouseDown", From.X, From.Y)
         Pump(450) ' the press becomes a drag after 300 ms
-        Mouse(GlobalFunctions.Pl, "MouseMove", ToPoint.X, ToPoint.Y)
+        If ToPoint.IsEmpty Then ToPoint = From Else Mouse(GlobalFunctions.Pl, "MouseMove", ToPoint.X, ToPoint.Y)
         Mouse(GlobalFunctions.Pl, "MouseUp", ToPoint.X, ToPoint.Y)
     End Sub
 
@@ -61,6 +61,11 @@ Public Class MouseTests
         Gv.Btn_Undo.PerformClick()
         Assert.Equal(Monday.AddHours(9), CDate(Task(C)("DEBUT")))
         Assert.False(Gv.Btn_Undo.Enabled)
+        ' Held past the timer and released without a move: the drop sees the task on its own row.
+        Dim Row As String = Nothing, F = GetType(NewPlane).GetField("DraggingCurrentTaskEvent", BindingFlags.NonPublic Or BindingFlags.Instance)
+        F.SetValue(GlobalFunctions.Pl, [Delegate].Combine(New NewPlane.DraggingCurrentTaskEventHandler(Sub() Row = GlobalFunctions.Rg.GetRessourceByy(GlobalFunctions.CurrentDr("y"))), F.GetValue(GlobalFunctions.Pl)))
+        DragTo(At(Monday.AddHours(9), "R2"), Nothing)
+        Assert.Equal("R2", Row)
     End Sub
 
     <Fact>
@@ -102,14 +107,14 @@ Public Class MouseTests
             Mouse(GlobalFunctions.Pl, "MouseMove", Q.X, Q.Y)
             Dim Ch = Choice
             OnDialog(Sub(F)
-                         If Ch = DialogResult.OK Then CType(F, PropertyLink).NUD_Chvt.Value = 25 : CType(F, PropertyLink).Btn_Update.PerformClick() Else CType(F, PropertyLink).Btn_Close.PerformClick()
+                         If Ch = DialogResult.OK Then CType(F, PropertyLink).NUD_Chvt.Value = -10 : CType(F, PropertyLink).Btn_Update.PerformClick() Else CType(F, PropertyLink).Btn_Close.PerformClick()
                      End Sub)
             Mouse(GlobalFunctions.Pl, "MouseUp", Q.X, Q.Y)
         Next
         Dim Links = Db.Fill("SELECT * FROM PLANNING_LIEN_TACHES WHERE ID_DEPART = @p0", "L", Nothing, A)
         Assert.Equal(1, Links.Rows.Count)
         Assert.Equal(C, CInt(Links.Rows(0)("ID_ARRIVEE")))
-        Assert.Equal(0.25, CDbl(Links.Rows(0)("CHEVAUCHEMENT")))
+        Assert.Equal(-0.1, CDbl(Links.Rows(0)("CHEVAUCHEMENT")), 6) ' a negative overlap: a wait
     End Sub
 
     <Fact>

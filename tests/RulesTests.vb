@@ -15,6 +15,7 @@ Public Class RulesTests
         GlobalFunctions.StartDate = #12/6/2026 3:00:00 PM#
         Assert.Equal(#11/30/2026#, GlobalFunctions.StartDate)
         GlobalFunctions.Zoom = GlobalFunctions.ZoomType.Month
+        Assert.Equal({30 * 1440, 1}, {GlobalFunctions.MZoom, GlobalFunctions.DZoom})
         GlobalFunctions.StartDate = #12/17/2026#
         Assert.Equal(#12/1/2026#, GlobalFunctions.StartDate)
         GlobalFunctions.StartDate = Date.Today.AddDays(40)
@@ -85,6 +86,7 @@ Public Class RulesTests
         Open()
         Using P As New Print(GlobalFunctions.Pl, GlobalFunctions.Rg, GlobalFunctions.Tl), Bmp As New Bitmap(1200, 200), G = Graphics.FromImage(Bmp)
             Dim R As New Rectangle(0, 0, 1200, 200)
+            G.Clear(Color.White)
             P.GetType.GetMethod("Pd_PrintPage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(P, {P.Pd, New Printing.PrintPageEventArgs(G, R, R, Nothing)})
             ' Below its title, the page holds the timeline's own image, pixel for pixel, from y 30.
             Dim Img = CType(GlobalFunctions.Tl.ImgPl, Bitmap)
@@ -93,6 +95,7 @@ Public Class RulesTests
                     Assert.Equal(Img.GetPixel(x, y).ToArgb, Bmp.GetPixel(x, y + 30).ToArgb)
                 Next
             Next
+            Assert.Equal(Color.White.ToArgb, Bmp.GetPixel(600, 20).ToArgb) ' the title's line is left to it
         End Using
     End Sub
 End Class

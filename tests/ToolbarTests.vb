@@ -72,6 +72,15 @@ Public Class ToolbarTests
         Assert.Contains("<RowHeight>60</RowHeight>", Config("Journée"))
         Assert.Contains("<Calage>15</Calage>", Config("Journée"))
         Assert.Equal(60 - 2 * GlobalFunctions.DepTask, CInt(Loaded(A)("h")))
+        ' A hidden half hour a day: the next day's graduation comes 23.5 columns on, where its hours end.
+        Gv.TS_Zoom.SelectedItem = "Heure"
+        OnDialog(Sub(F)
+                     CType(F, Params).Txt_HiddenPeriod.Text = "12:00-12:30"
+                     CType(F, Params).Btn_Update.PerformClick()
+                 End Sub)
+        Gv.TS_Param.PerformClick()
+        GlobalFunctions.Tl.GetImage(0, 1).Dispose()
+        Assert.Equal(GlobalFunctions.Color_TimLineLine.ToArgb, CType(GlobalFunctions.Tl.ImgPl, Bitmap).GetPixel(CInt(23.5 * GlobalFunctions.ColumnWidth) - 1, 15).ToArgb)
     End Sub
 
     <Fact>
@@ -80,6 +89,7 @@ Public Class ToolbarTests
                      CType(F, Options).Pnl_BackGround.BackColor = Color.Ivory
                      CType(F, Options).NUD_DepTask.Value = 7
                      CType(F, Options).Ch_StopEnd.Checked = True
+                     CType(F, Options).Ch_NWPeriodInFront.Checked = True
                      CType(F, Options).Btn_Update.PerformClick()
                  End Sub)
         Gv.TS_Options.PerformClick()
@@ -87,6 +97,11 @@ Public Class ToolbarTests
         Assert.Contains("<DepTask>7</DepTask>", Config())
         Assert.Contains("<StopEnd>True</StopEnd>", Config())
         Assert.Equal(7, CInt(Loaded(A)("y")))
+        ' With the background in front, the grid scrolls with the board: day 21's line, 25 px in.
+        GlobalFunctions.Pl.AutoScrollPosition = New Point(20 * GlobalFunctions.ColumnWidth + 25, 0)
+        Using Img = CType(GlobalFunctions.Pl.GetImage(0, GlobalFunctions.Pl.Width), Bitmap)
+            Assert.Equal(GlobalFunctions.Color_VerticalLine.ToArgb, Img.GetPixel(GlobalFunctions.ColumnWidth - 25, 25).ToArgb)
+        End Using
     End Sub
 
     <Fact>
