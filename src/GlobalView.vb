@@ -981,7 +981,7 @@ Public Class GlobalView
         ' This scrolls one column while there is room. At the left edge it moves the loaded window
         ' back a week instead.
         If Pl.HorizontalScroll.Value >= GlobalFunctions.ColumnWidth Then
-            Pl.AutoScrollPosition = New Point(Pl.HorizontalScroll.Value - GlobalFunctions.ColumnWidth, Pl.AutoScrollPosition.Y)
+            Pl.AutoScrollPosition = New Point(Pl.HorizontalScroll.Value - GlobalFunctions.ColumnWidth, Pl.VerticalScroll.Value)
         Else
             GlobalFunctions.StartDate = GlobalFunctions.StartDate.AddDays(-7)
             ' Navigating by week reloads a three-month window, not the span derived from
@@ -996,7 +996,7 @@ Public Class GlobalView
     Private Sub TSNext_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSNext.Click
 
         If Pl.HorizontalScroll.Value < Pl.HorizontalScroll.Maximum - GlobalFunctions.ColumnWidth Then
-            Pl.AutoScrollPosition = New Point(Pl.HorizontalScroll.Value + GlobalFunctions.ColumnWidth, Pl.AutoScrollPosition.Y)
+            Pl.AutoScrollPosition = New Point(Pl.HorizontalScroll.Value + GlobalFunctions.ColumnWidth, Pl.VerticalScroll.Value)
         Else
             GlobalFunctions.StartDate = GlobalFunctions.StartDate.AddDays(7)
             GlobalFunctions.LastDate = GlobalFunctions.StartDate.AddMonths(3)
@@ -1039,7 +1039,7 @@ Public Class GlobalView
     Sub GotoDate(ByVal D As Date)
         Dim X As Integer
         X = Pl.GetXFromDate(D)
-        Pl.AutoScrollPosition = New Point(X - 10, Pl.AutoScrollPosition.Y)
+        Pl.AutoScrollPosition = New Point(X - 10, Pl.VerticalScroll.Value)
         Pl.Refresh()
         TL.Refresh()
     End Sub
@@ -1077,9 +1077,9 @@ Public Class GlobalView
         Dim P As Point = New Point(Pl.HorizontalScroll.Value, Pl.VerticalScroll.Value) : Pl.AutoScrollPosition = New Point(0, 0)
         Dim D1, D2 As Date, Cal As New PolyCalendar
         Cal.SelectedDate = Date.Today : Cal.Text = "Date de début pour l'impression"
-        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D1 = Cal.SelectedDate Else Pl.AutoScrollPosition = P : Exit Sub
+        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D1 = Cal.SelectedDate Else Pl.AutoScrollPosition = P : TL.Refresh() : Exit Sub
         Cal.SelectedDate = D1 : Cal.Text = "Date de fin pour l'impression"
-        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D2 = Cal.SelectedDate Else Pl.AutoScrollPosition = P : Exit Sub
+        If Cal.ShowDialog = Windows.Forms.DialogResult.OK Then D2 = Cal.SelectedDate Else Pl.AutoScrollPosition = P : TL.Refresh() : Exit Sub
         Dim x1, x2, Wd, hd As Integer, HHead As Integer = 80
         ' The end date is made inclusive by measuring up to the start of the next day.
         x1 = Pl.GetXFromDate(D1) : x2 = Pl.GetXFromDate(D2.AddDays(1))
@@ -1105,7 +1105,7 @@ Public Class GlobalView
         Dim AdrImg As String = IO.Path.Combine(Application.StartupPath, "Planning.jpg")
         BMP.Save(AdrImg, Imaging.ImageFormat.Jpeg)
         Graph.Dispose() : BMP.Dispose()
-        Pl.AutoScrollPosition = P
+        Pl.AutoScrollPosition = P : TL.Refresh()
         Call PolymorpheRévolution.GlobalFunctions.FollowHyperLink(AdrImg)
     End Sub
 

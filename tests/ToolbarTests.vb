@@ -122,6 +122,12 @@ Public Class ToolbarTests
         Gv.TSPrevious.PerformClick()
         Assert.Equal(Start.AddDays(-7), GlobalFunctions.StartDate)
         Assert.Equal(Start.AddDays(-7).AddMonths(3), GlobalFunctions.LastDate)
+        ' On a board scrolled down, a step keeps the rows in view.
+        For i = 3 To 30 : AddRessource("R" & i.ToString, i) : Next
+        Gv.TSRefresh.PerformClick()
+        GlobalFunctions.Pl.AutoScrollPosition = New Point(0, 300)
+        Gv.TSNext.PerformClick()
+        Assert.Equal(300, GlobalFunctions.Pl.VerticalScroll.Value)
     End Sub
 
     <Fact>
