@@ -42,9 +42,11 @@ Public Class TimeLine
         ' One bitmap covers the full scrollable width.
         ImgPl = New Bitmap(Pl.HorizontalScroll.Maximum, Height)
         Dim G As Graphics = Graphics.FromImage(ImgPl)
-        G.FillRectangle(New SolidBrush(Color_TimLineBackGround), New Rectangle(New Point(0, 0), ImgPl.Size))
+        Dim BackBrush As New SolidBrush(Color_TimLineBackGround), NowPen As New Pen(Brushes.Red, 3)
+        G.FillRectangle(BackBrush, New Rectangle(New Point(0, 0), ImgPl.Size))
         Dim x As Integer = Pl.GetXFromDate(Now)
-        G.DrawLine(New Pen(Brushes.Red, 3), x - 1, Height - 10, x - 1, Height)
+        G.DrawLine(NowPen, x - 1, Height - 10, x - 1, Height)
+        BackBrush.Dispose() : NowPen.Dispose()
 
         Dim dNow As Date = StartDate
         ' Moves back to the Monday of StartDate's week; a Sunday (DayOfWeek 0) moves back six days.
