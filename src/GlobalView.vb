@@ -234,9 +234,9 @@ Public Class GlobalView
         If GlobalFunctions.CurrentDr Is Nothing Then Exit Sub
         ' This takes the next task on the same resource and ends this one where it starts. With
         ' none, nothing is saved, but the view still reloads.
-        Dim PreviousDrs As DataRow() = GlobalFunctions.Tasks.Select("RESSOURCE = '" & GlobalFunctions.CurrentDr("RESSOURCE") & "' AND DEBUT > '" & GlobalFunctions.CurrentDr("FIN").ToString & "'", "DEBUT")
-        If PreviousDrs.Length > 0 Then
-            GlobalFunctions.CurrentDr("FIN") = PreviousDrs(0)("DEBUT")
+        Dim NextDrs As DataRow() = GlobalFunctions.Tasks.Select("RESSOURCE = '" & GlobalFunctions.CurrentDr("RESSOURCE") & "' AND DEBUT > '" & GlobalFunctions.CurrentDr("FIN").ToString & "'", "DEBUT")
+        If NextDrs.Length > 0 Then
+            GlobalFunctions.CurrentDr("FIN") = NextDrs(0)("DEBUT")
             _Pold.SaveDatarow(GlobalFunctions.CurrentDr, False, 0, "")
             ReloadTask(GlobalFunctions.CurrentDr)
         End If

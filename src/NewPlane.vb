@@ -753,11 +753,11 @@ Public Class NewPlane
             Y += e.Graphics.MeasureString(IsNull(TpDr("COMMENTAIRE"), ""), FLine2, e.Bounds.Width).Height + 5
             e.Graphics.DrawLine(Pens.Blue, 0, Y, e.Bounds.Width, Y)
 
-            Dim mp1 As String = Gv._Pold.GetDataScalar("SELECT dbo.Planning_GetToolTip(" & TpDr("ID").ToString & ")", False, False)
-            If mp1 <> "" Then
+            Dim ExtraText As String = Gv._Pold.GetDataScalar("SELECT dbo.Planning_GetToolTip(" & TpDr("ID").ToString & ")", False, False)
+            If ExtraText <> "" Then
                 Y += 5
-                e.Graphics.DrawString(mp1, FLine2, Brushes.Black, DecalageX, Y)
-                Y += e.Graphics.MeasureString(mp1, FLine2, e.Bounds.Width).Height + 5
+                e.Graphics.DrawString(ExtraText, FLine2, Brushes.Black, DecalageX, Y)
+                Y += e.Graphics.MeasureString(ExtraText, FLine2, e.Bounds.Width).Height + 5
                 e.Graphics.DrawLine(Pens.Blue, 0, Y, e.Bounds.Width, Y)
 
             End If
