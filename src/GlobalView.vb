@@ -302,7 +302,7 @@ Public Class GlobalView
             ' string makes LoadXml throw.
             For Each Node As XmlNode In X.ChildNodes(0)
                 Select Case Node.Name
-                    Case "Zoom" : TS_Zoom.SelectedItem = Node.InnerText.ToString
+                    Case "Zoom" : TS_Zoom.SelectedItem = Node.InnerText
                     Case "SP2" : SP2.SplitterDistance = CInt(Node.InnerText)
                     ' Image 0 (Check_h) means smoothing is on and image 1 (Error_h) means it is
                     ' off.
@@ -348,7 +348,7 @@ Public Class GlobalView
                     Case "RowHeight" : GlobalFunctions.RowHeight = CInt(Node.InnerText)
                     Case "ColumnWidth" : GlobalFunctions.ColumnWidth = CInt(Node.InnerText)
                     Case "Zoom"
-                        TS_Zoom.SelectedItem = Node.InnerText.ToString
+                        TS_Zoom.SelectedItem = Node.InnerText
                     Case "SP2" : SP2.SplitterDistance = CInt(Node.InnerText)
                     Case "Lissage" : _Lissage = CBool(Node.InnerText) : TSLissage.Image = Img.Images(IIf(_Lissage = True, 0, 1))
                     Case "Decal_Charge" : DTP_CH2.Value = DTP_CH1.Value.AddDays(CInt(Node.InnerText))
@@ -584,16 +584,16 @@ Public Class GlobalView
                         If CBool(_Pold.IsNull(_Pols.CurrentDatarow("SECONDAIRE"), False)) = True Then
                             Dim P1 As Point = GetPointPl(e.X, e.Y)
                             For Each Ctl In Pl.Controls
-                                If CType(Ctl, Object).GetType Is GetType(Threading.Tasks.Task) Then
-                                    If CType(Ctl, Object).Left <= P1.X _
-                                    And CType(Ctl, Object).Top <= P1.Y _
-                                    And CType(Ctl, Object).Left + CType(Ctl, Object).Width >= P1.X _
-                                    And CType(Ctl, Object).Top + CType(Ctl, Object).Height >= P1.Y Then
-                                        CType(Ctl, Object).Inactive = False
-                                        TDrop = CType(Ctl, Object)
-                                    Else : CType(Ctl, Object).Inactive = True
+                                If Ctl.GetType Is GetType(Threading.Tasks.Task) Then
+                                    If Ctl.Left <= P1.X _
+                                    And Ctl.Top <= P1.Y _
+                                    And Ctl.Left + Ctl.Width >= P1.X _
+                                    And Ctl.Top + Ctl.Height >= P1.Y Then
+                                        Ctl.Inactive = False
+                                        TDrop = Ctl
+                                    Else : Ctl.Inactive = True
                                     End If
-                                    CType(Ctl, Object).Refresh()
+                                    Ctl.Refresh()
                                 End If
                             Next
                         End If

@@ -574,7 +574,7 @@ Public Class NewPlane
             Dim LRect As New Rectangle(x, y, w, h)
             If IsNull(Dr("Inactive"), False) Then
                 Lb = New SolidBrush(Color.Snow)
-                g.FillRectangle((Lb), LRect)
+                g.FillRectangle(Lb, LRect)
             Else
                 If Degrad Then
                     lBasic = New LinearGradientBrush(LRect, c1, c2, LinearGradientMode.BackwardDiagonal)
@@ -583,7 +583,7 @@ Public Class NewPlane
                 Else
                     Lb = New SolidBrush(c1)
                     If c1 = c2 Then
-                        g.FillRectangle((Lb), LRect)
+                        g.FillRectangle(Lb, LRect)
                     Else
                         g.FillRectangle(Lb, New Rectangle(LRect.Left, LRect.Top, LRect.Width, Math.Round(LRect.Height / 2)))
                         lBasic = New SolidBrush(c2)

@@ -50,9 +50,7 @@ Public Class TimeLine
 
         Dim dNow As Date = StartDate
         ' Moves back to the Monday of StartDate's week; a Sunday (DayOfWeek 0) moves back six days.
-        Dim MyDate As Date = dNow.AddDays(-((CInt(dNow.DayOfWeek) + 6) Mod 7))
-
-        dNow = MyDate.Date
+        dNow = dNow.AddDays(-((CInt(dNow.DayOfWeek) + 6) Mod 7)).Date
         Dim EndDate As Date = Pl.GetDateFromX(ImgPl.Width)
         Dim f As String
         While dNow < EndDate
