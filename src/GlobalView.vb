@@ -426,13 +426,13 @@ Public Class GlobalView
 #Region "Evènement des Polymorphes"
     Sub Polymorphe_CellValidated(ByVal P As PolymorpheRévolution.Polymorphe, ByVal e As PolymorpheRévolution.PolEventValidating)
         Select Case P.Id
-            Case "PLANNING_TACHES_INDIVIDUELLES"
+            Case GlobalFunctions.Pol_Task
                 ' This assumes the edited task is loaded in Tasks. If Select returns no row,
                 ' indexing (0) throws.
                 GlobalFunctions.CurrentDr = GlobalFunctions.Tasks.Select("ID = " & P.CurrentDataRow("ID").ToString)(0)
                 ReloadTask(GlobalFunctions.CurrentDr)
-            Case "PLANNING_CALENDRIERS"
-            Case "PLANNING_PERIODES_NON_TRAVAILLEES"
+            Case GlobalFunctions.Pol_Calendar
+            Case GlobalFunctions.Pol_CalendarNW
 
         End Select
     End Sub
@@ -440,7 +440,7 @@ Public Class GlobalView
     Sub Polymorphe_AfterDelete(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim Dg As PolymorpheRévolution.Polymorphe = CType(sender, PolymorpheRévolution.Polymorphe)
         Select Case Dg.Id
-            Case "PLANNING_CALENDRIERS"
+            Case GlobalFunctions.Pol_Calendar
         End Select
     End Sub
 #End Region
@@ -749,7 +749,6 @@ Public Class GlobalView
             Case "Semaine" : GlobalFunctions.Zoom = GlobalFunctions.ZoomType.Week
             Case "15 Jours" : GlobalFunctions.Zoom = GlobalFunctions.ZoomType.TwoWeek
             Case "Mois" : GlobalFunctions.Zoom = GlobalFunctions.ZoomType.Month
-            Case "Semaine" : GlobalFunctions.Zoom = GlobalFunctions.ZoomType.Week
         End Select
         ' While settings load, this handler only switches the zoom. Saving is skipped, and
         ' RefreshPlanning also exits on _StopEvt.

@@ -673,7 +673,7 @@ Public Class NewPlane
 
     End Sub
     Private Sub DrawLine(ByVal G As Graphics, ByVal x As Integer, ByVal y As Integer, ByVal x1 As Integer, ByVal y1 As Integer, ByVal IdStart As Integer, ByVal IdEnd As Integer)
-        Dim p As New Pen(If(IdStart = IdLinkClic, Brushes.Orange, Brushes.SteelBlue), 5)
+        Dim p As New Pen(If(IdStart = IdLinkClic, Color.Orange, BackColorLink), WidthLink)
         DtLinks.Rows.Add(New Object() {Math.Min(x, x1), Math.Min(y, y1), Math.Max(x, x1), Math.Max(y, y1), IdStart, IdEnd})
         G.DrawLine(p, x - Me.HorizontalScroll.Value, y - Me.VerticalScroll.Value, x1 - Me.HorizontalScroll.Value, y1 - Me.VerticalScroll.Value)
         p.Dispose()
